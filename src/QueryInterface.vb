@@ -208,6 +208,7 @@ Partial Public Class QueryInterface
                 If destTn Is Nothing Then
                     'create the table node, child it & move it
                     destTn = New TreeNode(tableName)
+                    destTn.Tag = NodeType.Table
                     destTreeView.Nodes.Add(destTn)
                 End If
 

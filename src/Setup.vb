@@ -33,6 +33,13 @@ Public Class Setup
 		Dim queryForm As New QueryInterface
 		Me.Hide()
 		queryForm.Show(XMLFileName)
+		' The query form is modal; once it closes, closing Setup ends the program.
+		Me.Close()
+	End Sub
+
+	Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+		' Setup is not modal, so the button's DialogResult alone does not close it.
+		Me.Close()
 	End Sub
 
 	Private Sub txtServerName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtServerName.TextChanged, txtXMLFileName.TextChanged, txtDatabaseName.TextChanged
