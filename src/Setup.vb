@@ -8,6 +8,11 @@ Public Class Setup
 	''' </summary>
 	<STAThread()> _
 	Public Shared Sub Main()
+		' Mono only prints an error that no handler catches, then quits; show it and offer to go on,
+		' as .NET does.
+		AddHandler Application.ThreadException, Sub(sender, e)
+			If New ThreadExceptionDialog(e.Exception).ShowDialog() = DialogResult.Abort Then Application.Exit()
+		End Sub
 		Application.Run(New Setup)
 	End Sub
 
@@ -33,7 +38,12 @@ Public Class Setup
 		Dim queryForm As New QueryInterface
 		Me.Hide()
 		queryForm.Show(XMLFileName)
-		' The query form is modal; once it closes, closing Setup ends the program.
+		' The query form is modal; once it returns, closing Setup ends the program. When the SQL Text
+		' window's Cancel has ended it with Application.Exit, Setup is gone already, and under Mono
+		' the quit message of that call is lost with it, so the process ends here.
+		If Me.IsDisposed Then
+			Environment.Exit(0)
+		End If
 		Me.Close()
 	End Sub
 
