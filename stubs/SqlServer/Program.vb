@@ -166,7 +166,7 @@ Module Program
                     tokens.Done(If(i < results.Count - 1, &H11, &H10), rowCounts(i))
                 Next
             End Using
-        Catch ex As SqliteException
+        Catch ex As Exception ' SQLite's errors, and Microsoft.Data.Sqlite's, such as a missing parameter
             tokens = New Tokens()
             tokens.Error(ex.Message, 50000)
         End Try
