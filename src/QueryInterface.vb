@@ -65,7 +65,7 @@ Partial Public Class QueryInterface
         Dim t As Integer
         ' Rows stack in the order added, each one margin below the last.
         If (mFilterItemUserConrols.Count = 0) Then
-            t = btnAdd.Bottom + margin
+            t = btnAddFilterItem.Bottom + margin
         Else
             t = CType(mFilterItemUserConrols(mFilterItemUserConrols.Count - 1), FilterItemUserControl).Bottom + margin
         End If
@@ -87,6 +87,7 @@ Partial Public Class QueryInterface
         Dim filterItem As FilterItemUserControl = CType(mFilterItemUserConrols(mFilterItemUserConrols.Count - 1), FilterItemUserControl)
         mFilterItemUserConrols.Remove(filterItem)
         grpFilterItems.Controls.Remove(filterItem)
+        filterItem.Dispose()
     End Sub
 
     Private Sub grpFilterItems_Layout(ByVal sender As Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles grpFilterItems.Layout
@@ -140,7 +141,7 @@ Partial Public Class QueryInterface
         Dim child As Xml.XmlNode
         ' The descendant axis also matches ChildTable elements nested at any depth under the
         ' table.
-        Dim childList As Xml.XmlNodeList = mxmldoc.SelectNodes("//Table[@Name='" & tableName & "']//ChildTable")
+        Dim childList As Xml.XmlNodeList = mxmldoc.SelectNodes("//Table[@Name=" & Utility.Tools.XPathLiteral(tableName) & "]//ChildTable")
         list.Items.Clear()
         For Each child In childList
             list.Items.Add(Utility.Tools.GetAttributeOrEmpty(child, "Name"))

@@ -30,7 +30,7 @@ Public Class Support
 
             ' Columns are matched by table name across the whole document, at any depth. Tables
             ' that share a name each list the columns of all of them.
-            xmlNodes = xmlDoc.SelectNodes("//Table[@Name='" & tableName & "']//Column")
+            xmlNodes = xmlDoc.SelectNodes("//Table[@Name=" & Tools.XPathLiteral(tableName) & "]//Column")
             For Each xmlNodeColumn In xmlNodes
                 nodeColumn = New TreeNode(Tools.GetAttributeOrEmpty(xmlNodeColumn, "Name"))
                 nodeColumn.Tag = NodeType.Column
@@ -53,7 +53,7 @@ Public Class Support
     ''' An unknown table name matches nothing, so the combo is left empty.
     ''' </summary>
     Public Shared Sub FillColumnCombo(ByVal cbo As ComboBox, ByVal tableName As String, ByVal xmlDoc As XML.XmlDocument)
-        Dim xmlNodesColumn As XML.XmlNodeList = xmlDoc.SelectNodes("//Table[@Name='" & tableName & "']//Column")
+        Dim xmlNodesColumn As XML.XmlNodeList = xmlDoc.SelectNodes("//Table[@Name=" & Tools.XPathLiteral(tableName) & "]//Column")
         Dim xmlColumn As XML.XmlNode
         cbo.Items.Clear()
          For Each xmlColumn In xmlNodesColumn

@@ -18,4 +18,14 @@ Public Class Tools
         Return Text.RegularExpressions.Regex.Replace(name, "(?<=.)([A-Z])", " $1")
     End Function
 
+    ''' <summary>
+    ''' The value as an XPath string literal: in the quotes it does not hold, or joined with
+    ''' concat() where it holds both.
+    ''' </summary>
+    Public Shared Function XPathLiteral(ByVal value As String) As String
+        If Not value.Contains("'") Then Return "'" & value & "'"
+        If Not value.Contains("""") Then Return """" & value & """"
+        Return "concat('" & value.Replace("'", "',""'"",'") & "')"
+    End Function
+
 End Class
