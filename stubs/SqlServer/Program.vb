@@ -144,27 +144,22 @@ Module Program
                 For Each parameter As KeyValuePair(Of String, Object) In parameters
                     command.Parameters.AddWithValue(parameter.Key, If(parameter.Value, DBNull.Value))
                 Next
-                Dim results As New List(Of Tokens)()
-                Dim rowCounts As New List(Of Integer)()
                 Using reader As SqliteDataReader = command.ExecuteReader()
+                    Dim more As Boolean
                     Do
-                        Dim result As New Tokens()
                         Dim rowCount As Integer = 0
                         If reader.FieldCount > 0 Then
-                            result.ColumnMetadata(reader)
+                            tokens.ColumnMetadata(reader)
                             While reader.Read()
-                                result.Row(reader)
+                                tokens.Row(reader)
                                 rowCount += 1
                             End While
                         End If
-                        results.Add(result)
-                        rowCounts.Add(rowCount)
-                    Loop While reader.NextResult()
+                        ' DONE says whether another result follows.
+                        more = reader.NextResult()
+                        tokens.Done(If(more, &H11, &H10), rowCount)
+                    Loop While more
                 End Using
-                For i As Integer = 0 To results.Count - 1
-                    tokens.Write(results(i).ToArray())
-                    tokens.Done(If(i < results.Count - 1, &H11, &H10), rowCounts(i))
-                Next
             End Using
         Catch ex As Exception ' SQLite's errors, and Microsoft.Data.Sqlite's, such as a missing parameter
             tokens = New Tokens()
