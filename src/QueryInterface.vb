@@ -3,7 +3,7 @@ Partial Public Class QueryInterface
     Private Const margin As Integer = 4
 
     Private mxmldoc As Xml.XmlDocument
-    Private mFilterItemUserConrols As New ArrayList()
+    Private mFilterItemUserControls As New ArrayList()
 
     Public Sub New()
         MyBase.New()
@@ -61,13 +61,13 @@ Partial Public Class QueryInterface
 
     Private Sub btnAddFilterItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddFilterItem.Click
         ' The second argument is True for every row except the first.
-        Dim filterItem As New FilterItemUserControl(mxmldoc, mFilterItemUserConrols.Count > 0)
+        Dim filterItem As New FilterItemUserControl(mxmldoc, mFilterItemUserControls.Count > 0)
         Dim t As Integer
         ' Rows stack in the order added, each one margin below the last.
-        If (mFilterItemUserConrols.Count = 0) Then
+        If (mFilterItemUserControls.Count = 0) Then
             t = btnAddFilterItem.Bottom + margin
         Else
-            t = CType(mFilterItemUserConrols(mFilterItemUserConrols.Count - 1), FilterItemUserControl).Bottom + margin
+            t = CType(mFilterItemUserControls(mFilterItemUserControls.Count - 1), FilterItemUserControl).Bottom + margin
         End If
 
         filterItem.Top = t
@@ -75,17 +75,17 @@ Partial Public Class QueryInterface
         filterItem.Left = 8
         grpFilterItems.Controls.Add(filterItem)
         filterItem.Visible = True
-        mFilterItemUserConrols.Add(filterItem)
+        mFilterItemUserControls.Add(filterItem)
     End Sub
 
     Private Sub btnRemoveFilterItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveFilterItem.Click
-        If mFilterItemUserConrols.Count = 0 Then
+        If mFilterItemUserControls.Count = 0 Then
             Exit Sub
         End If
         ' Only the last row is removed, so the remaining rows keep their positions. An empty list
         ' does nothing.
-        Dim filterItem As FilterItemUserControl = CType(mFilterItemUserConrols(mFilterItemUserConrols.Count - 1), FilterItemUserControl)
-        mFilterItemUserConrols.Remove(filterItem)
+        Dim filterItem As FilterItemUserControl = CType(mFilterItemUserControls(mFilterItemUserControls.Count - 1), FilterItemUserControl)
+        mFilterItemUserControls.Remove(filterItem)
         grpFilterItems.Controls.Remove(filterItem)
         filterItem.Dispose()
     End Sub
@@ -103,7 +103,7 @@ Partial Public Class QueryInterface
         lblValue.Left = lblOperator.Right + margin - 1
         lblValue.Width = w
         Dim filterItem As FilterItemUserControl
-        For Each filterItem In mFilterItemUserConrols
+        For Each filterItem In mFilterItemUserControls
             filterItem.Left = margin
             ' For a width of 792, each row spans 786 starting at 4.
             filterItem.Width = grpFilterItems.Width - (margin * 2 - 2)
@@ -234,7 +234,7 @@ Partial Public Class QueryInterface
         Next
 
         Dim filterItem As FilterItemUserControl
-        For Each filterItem In mFilterItemUserConrols
+        For Each filterItem In mFilterItemUserControls
             Dim addFilterItem As New BaseQuery.FilterItem()
             addFilterItem.Conjugation = filterItem.Conjugation
             addFilterItem.Table = filterItem.TableName
