@@ -25,7 +25,7 @@ Partial Public Class QueryInterface
     Friend WithEvents btnAdd As System.Windows.Forms.Button
     Friend WithEvents Splitter4 As System.Windows.Forms.Splitter
     Friend WithEvents tvwColumnsAvail As System.Windows.Forms.TreeView
-    Friend WithEvents lblTableHuh As System.Windows.Forms.GroupBox
+    Friend WithEvents grpColumnsToDisplay As System.Windows.Forms.GroupBox
 #Region " Windows Form Designer generated code "
 
     'Form overrides dispose to clean up the component list.
@@ -70,13 +70,13 @@ Partial Public Class QueryInterface
         Me.btnAdd = New System.Windows.Forms.Button
         Me.Splitter4 = New System.Windows.Forms.Splitter
         Me.tvwColumnsAvail = New System.Windows.Forms.TreeView
-        Me.lblTableHuh = New System.Windows.Forms.GroupBox
+        Me.grpColumnsToDisplay = New System.Windows.Forms.GroupBox
         Me.Panel2.SuspendLayout()
         Me.GroupBox1.SuspendLayout()
         Me.grpFilterItems.SuspendLayout()
         Me.GroupBox4.SuspendLayout()
         Me.Panel1.SuspendLayout()
-        Me.lblTableHuh.SuspendLayout()
+        Me.grpColumnsToDisplay.SuspendLayout()
         Me.SuspendLayout()
         '
         'Panel2
@@ -301,26 +301,26 @@ Partial Public Class QueryInterface
         Me.tvwColumnsAvail.Size = New System.Drawing.Size(237, 221)
         Me.tvwColumnsAvail.TabIndex = 0
         '
-        'lblTableHuh
+        'grpColumnsToDisplay
         '
-        Me.lblTableHuh.Controls.Add(Me.tvwColumnsUsed)
-        Me.lblTableHuh.Controls.Add(Me.Panel1)
-        Me.lblTableHuh.Controls.Add(Me.Splitter4)
-        Me.lblTableHuh.Controls.Add(Me.tvwColumnsAvail)
-        Me.lblTableHuh.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.lblTableHuh.Location = New System.Drawing.Point(0, 43)
-        Me.lblTableHuh.Name = "lblTableHuh"
-        Me.lblTableHuh.Size = New System.Drawing.Size(792, 240)
-        Me.lblTableHuh.TabIndex = 13
-        Me.lblTableHuh.TabStop = False
-        Me.lblTableHuh.Text = "Columns To Display"
+        Me.grpColumnsToDisplay.Controls.Add(Me.tvwColumnsUsed)
+        Me.grpColumnsToDisplay.Controls.Add(Me.Panel1)
+        Me.grpColumnsToDisplay.Controls.Add(Me.Splitter4)
+        Me.grpColumnsToDisplay.Controls.Add(Me.tvwColumnsAvail)
+        Me.grpColumnsToDisplay.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grpColumnsToDisplay.Location = New System.Drawing.Point(0, 43)
+        Me.grpColumnsToDisplay.Name = "grpColumnsToDisplay"
+        Me.grpColumnsToDisplay.Size = New System.Drawing.Size(792, 240)
+        Me.grpColumnsToDisplay.TabIndex = 13
+        Me.grpColumnsToDisplay.TabStop = False
+        Me.grpColumnsToDisplay.Text = "Columns To Display"
         '
         'QueryInterface
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(792, 518)
         Me.Controls.Add(Me.Splitter2)
-        Me.Controls.Add(Me.lblTableHuh)
+        Me.Controls.Add(Me.grpColumnsToDisplay)
         Me.Controls.Add(Me.Splitter1)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.grpFilterItems)
@@ -334,7 +334,7 @@ Partial Public Class QueryInterface
         Me.grpFilterItems.ResumeLayout(False)
         Me.GroupBox4.ResumeLayout(False)
         Me.Panel1.ResumeLayout(False)
-        Me.lblTableHuh.ResumeLayout(False)
+        Me.grpColumnsToDisplay.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
