@@ -14,8 +14,6 @@ Public Class SQLTextForm
 
     End Sub
 
-    Private Const vbTab As String = Chr(9)
-    Private Const vbCRLF As String = Chr(13) & Chr(10)
     Private mSQLString As String
     Private mParameterCollection As ParameterInfoCollection
     ''' <summary>
@@ -23,7 +21,7 @@ Public Class SQLTextForm
     ''' value. It then blocks until the dialog closes.
     ''' </summary>
     Public Overloads Sub Show(ByVal sqlString As String, ByVal parameterCollection As ParameterInfoCollection)
-        txtSQLString.Text = sqlString.Replace(";", ";" & vbCRLF & vbCRLF)
+        txtSQLString.Text = sqlString.Replace(";", ";" & vbCrLf & vbCrLf)
         lstParams.Items.Clear()
         Dim parameter As ParameterInfo
         For Each parameter In parameterCollection
