@@ -46,7 +46,7 @@ Partial Public Class QueryInterface
         If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", False) Then
             Dim destTreeView As TreeView = CType(sender, TreeView)
             Dim sourceTreeNode As TreeNode = CType(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
-            MoveTreeNode(sourceTreeNode, CType(sourceTreeNode.TreeView, TreeView), destTreeView)
+            MoveTreeNode(sourceTreeNode, sourceTreeNode.TreeView, destTreeView)
 
         End If
     End Sub
@@ -204,7 +204,7 @@ Partial Public Class QueryInterface
                 End If
             Else
                 'It is a column
-                tableName = CType(tvwNode.Parent, TreeNode).Text
+                tableName = tvwNode.Parent.Text
                 destTn = FindTableNode(tableName, destTreeView)
                 If destTn Is Nothing Then
                     'create the table node, child it & move it
