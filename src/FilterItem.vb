@@ -94,16 +94,16 @@ Partial Public Class FilterItemUserControl
     Private Sub FilterItem_Layout(ByVal sender As Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles MyBase.Layout
         ' Five equal columns with 3-pixel gaps: at Width 448, 448 \ 5 - 3 = 86, giving lefts
         ' 1, 90, 179, 268, 357.
-        Dim width As Integer = Me.Width \ 5 - 3
+        Dim width As Integer = Me.Width \ 5 - Support.margin
         Me.cboConjugate.Left = 1
         Me.cboConjugate.Width = width
-        Me.cboTable.Left = Me.cboConjugate.Right + 3
+        Me.cboTable.Left = Me.cboConjugate.Right + Support.margin
         Me.cboTable.Width = width
-        Me.cboColumn.Left = Me.cboTable.Right + 3
+        Me.cboColumn.Left = Me.cboTable.Right + Support.margin
         Me.cboColumn.Width = width
-        Me.cboOperator.Left = Me.cboColumn.Right + 3
+        Me.cboOperator.Left = Me.cboColumn.Right + Support.margin
         Me.cboOperator.Width = width
-        Me.txtValue.Left = Me.cboOperator.Right + 3
+        Me.txtValue.Left = Me.cboOperator.Right + Support.margin
         Me.txtValue.Width = width
     End Sub
 End Class
